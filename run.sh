@@ -7,6 +7,7 @@ root=$PWD
 pids=()
 stop() { for p in "${pids[@]}"; do kill "$p" 2>/dev/null || true; done; wait 2>/dev/null || true; }
 trap stop EXIT
+trap "exit 130" INT TERM
 
 if [ "$(command -v fastcgi-mono-server4 nginx mysqld mcs | wc -l)" != 4 ]; then
     apt-get update -qq
