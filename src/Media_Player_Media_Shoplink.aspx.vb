@@ -22,7 +22,7 @@ Partial Public Class MediaPlayer_Media_Shoplink
     End Sub
 
     Protected Sub Page_Unload(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Unload
-
+        objCnn.Close()
     End Sub
 
     Private Sub ShowShop()
@@ -86,7 +86,7 @@ Partial Public Class MediaPlayer_Media_Shoplink
                 msgResult.InnerHtml = "ต้องเลือกอยากน้อย 1 สาขา"
             End If
         Catch ex As Exception
-            msgResult.InnerHtml = ex.ToString
+            msgResult.InnerHtml = Server.HtmlEncode(ex.Message)
         End Try
     End Sub
 

@@ -20,6 +20,14 @@ Public Class ShopLinkTests
         Return String.Join(" ", items)
     End Function
 
+    ' Client connections that the database server holds open, as its own mysql client reports them.
+    Private Shared Function ServerConnections() As Integer
+        Dim start As New ProcessStartInfo("mysql", "-N -e ""SHOW STATUS LIKE 'Threads_connected'""") With {.RedirectStandardOutput = True}
+        Using p As Process = Process.Start(start)
+            Return CInt(p.StandardOutput.ReadToEnd().Split(ControlChars.Tab)(1))
+        End Using
+    End Function
+
     ' Posts the form back from a fresh GET with btnSave and the given shops ticked.
     Private Shared Function Save(ByVal mediaId As Integer, ByVal ParamArray ticks As String()) As String
         Dim html As String = Open(mediaId)
@@ -39,6 +47,15 @@ Public Class ShopLinkTests
         Dim html As String = Open(1)
         Assert.Equal("1+ 2 3+", Shops(html))
         Assert.Contains("สาขาสีลม", html)
+    End Sub
+
+    <Fact>
+    Public Sub Open_ClosesItsConnection()
+        For i As Integer = 1 To 30
+            Open(1)
+        Next
+        ' The page's one pooled connection and the mysql client's own.
+        Assert.InRange(ServerConnections(), 1, 2)
     End Sub
 
     <Fact>
