@@ -26,21 +26,17 @@ Partial Public Class MediaPlayer_Media_Shoplink
     End Sub
 
     Private Sub ShowShop()
-        Dim dtData As DataTable
-
-        dtData = ListShop()
-
         ckShop.DataTextField = "ProductLevelName"
         ckShop.DataValueField = "ProductlevelID"
 
-        ckShop.DataSource = dtData
+        ckShop.DataSource = ListShop()
         ckShop.DataBind()
 
 
     End Sub
 
     Private Sub CheckShopLink()
-        Dim dtData As New DataTable
+        Dim dtData As DataTable
         Dim drFound As DataRow()
         Dim szFilter As String = ""
         dtData = ListShopLink(CInt(Request.QueryString("mediaid")))
@@ -91,14 +87,12 @@ Partial Public Class MediaPlayer_Media_Shoplink
     End Sub
 
     Private Sub InsertMediaShopLink(ByVal mediaid As Integer, ByVal ShopID As Integer)
-        Dim szSql As String = ""
-        szSql = "INSERT INTO mediashoplink(mediaid,shopid)VALUES(" & mediaid & "," & ShopID & ")"
+        Dim szSql As String = "INSERT INTO mediashoplink(mediaid,shopid)VALUES(" & mediaid & "," & ShopID & ")"
         objDB.sqlExecute(szSql, objCnn)
     End Sub
 
     Private Sub DeleteMediaShopLink(ByVal mediaID As Integer)
-        Dim szSql As String = ""
-        szSql = "DELETE FROM mediashoplink WHERE mediaid=" & mediaID
+        Dim szSql As String = "DELETE FROM mediashoplink WHERE mediaid=" & mediaID
         objDB.sqlExecute(szSql, objCnn)
     End Sub
 
