@@ -27,7 +27,7 @@ Partial Public Class MediaPlayer_Media_Shoplink
 
     Private Sub ShowShop()
         ckShop.DataTextField = "ProductLevelName"
-        ckShop.DataValueField = "ProductlevelID"
+        ckShop.DataValueField = "ProductLevelID"
 
         ckShop.DataSource = ListShop()
         ckShop.DataBind()
